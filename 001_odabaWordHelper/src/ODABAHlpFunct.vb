@@ -224,6 +224,8 @@ Public Class ODABAHlpFunct
                         Call Me.WordGlobal_definst.Selection.SetRange(sop, eop)
                         FindOperation += Me.WordGlobal_definst.Selection.Range.Text
                     End If
+                Else
+                    Call Me.WordGlobal_definst.Selection.SetRange(sop, sop)
                 End If
             End If
 
