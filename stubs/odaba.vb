@@ -308,7 +308,7 @@ Namespace Global.odaba
         Public Function assign(ByVal text As String) As Boolean
             Dim element As XElement = field(True)
             If element Is Nothing Then Return False
-            element.Value = text
+            element.Value = If(text, "")
             Return True
         End Function
     End Class
