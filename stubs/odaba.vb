@@ -154,6 +154,7 @@ Namespace Global.odaba
     Public Class [Property]
         Private ReadOnly owner As XElement    ' the element that holds the collection or field
         Private ReadOnly name As String
+        Private ReadOnly parent As [Property]
         Private index As Integer = -1         ' the selected instance, -1 for none
 
         Public Sub New(ByVal objectSpace As ObjectSpace, ByVal path As OSIString, ByVal mode As AccessModes)
@@ -164,6 +165,7 @@ Namespace Global.odaba
         Public Sub New(ByVal parent As [Property], ByVal path As String)
             owner = parent.instance()
             name = path
+            Me.parent = parent
         End Sub
 
         ''' <summary>The collection or field of that name in the selected instance, or Nothing where none is selected.</summary>
@@ -196,9 +198,8 @@ Namespace Global.odaba
             Return instances().Count
         End Function
 
-        ''' <summary>An instance is selected, or the property is opened on a field (text only).</summary>
         Public Function selected() As Boolean
-            Return index >= 0 OrElse (element() IsNot Nothing AndAlso Not element().HasElements)
+            Return index >= 0
         End Function
 
         Public Function first(Optional ByVal read_opt As Boolean = True) As Boolean
@@ -261,8 +262,9 @@ Namespace Global.odaba
             Return New Value(Me, name)
         End Function
 
-        ''' <summary>The property's own value, for a property opened on a field.</summary>
+        ''' <summary>The property's own value: for a property opened on a field, that field of the parent.</summary>
         Public Function value() As Value
+            If parent IsNot Nothing Then Return parent.value(name)
             Return New Value(Me, Nothing)
         End Function
     End Class

@@ -25,22 +25,14 @@ Module Program
         Dim ph As Object = hlp.BeginPath(Nothing, args(1))
         ph.first()
         Do While ph.selected()
-            hlp.RegLocation(ph)
-            For Each field As String In args(2).Split(","c)
-                hlp.WriteText(ph, field)
-                hlp.WriteText(Nothing, " ")
-            Next
+            WriteInstance(hlp, ph, args(2))
             If args.Length > 4 Then
                 ' BeginPath marks a relative path with "." in the string that it is given.
                 Dim nestedPath As String = args(3)
                 Dim nested As Object = hlp.BeginPath(ph, nestedPath)
                 nested.first()
                 Do While nested.selected()
-                    hlp.RegLocation(nested)
-                    For Each field As String In args(4).Split(","c)
-                        hlp.WriteText(nested, field)
-                        hlp.WriteText(Nothing, " ")
-                    Next
+                    WriteInstance(hlp, nested, args(4))
                     nested.next()
                 Loop
                 hlp.EndPath()
@@ -51,6 +43,15 @@ Module Program
         hlp.EndPath()
         hlp.CloseDoc()
         hlp.CloseDS()
+    End Sub
+
+    ''' <summary>Writes the selected instance's key and the fields named, comma-separated.</summary>
+    Sub WriteInstance(ByVal hlp As Object, ByVal ph As Object, ByVal fields As String)
+        hlp.RegLocation(ph)
+        For Each field As String In fields.Split(","c)
+            hlp.WriteText(ph, field)
+            hlp.WriteText(Nothing, " ")
+        Next
     End Sub
 
     Sub Import()
