@@ -61,6 +61,12 @@ Namespace Global.Word
             End If
             Return doc
         End Function
+
+        ''' <summary>The document in the file, under the file's name, so that Save writes back to it.</summary>
+        Public Function Open(ByVal FileName As Object) As Document
+            Open = Add(FileName)
+            Open.FullName = CStr(FileName)
+        End Function
     End Class
 
     Public Class Document

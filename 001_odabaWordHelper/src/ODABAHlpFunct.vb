@@ -76,7 +76,7 @@ Public Class ODABAHlpFunct
             newdoc = Me.WordGlobal_definst.documents.Add(uname, , , True)
             newdoc.SaveAs(dname)
         Else
-            newdoc = Me.WordGlobal_definst.documents.Add(dname, , , True)
+            newdoc = Me.WordGlobal_definst.documents.Open(dname)
         End If
 
         Call newdoc.Activate()
@@ -233,7 +233,7 @@ Public Class ODABAHlpFunct
 
     End Function
 
-    Public Function ProcessPosition(ByRef ph As [Property]) As Boolean
+    Public Function ProcessPosition(ByVal ph As [Property]) As Boolean
         Dim striw As String
         Dim lph As [Property]
         Dim pbegin As OSIString

@@ -219,9 +219,8 @@ Public Class ODocument
             newdoc = WordGlobal_definst.Documents.Add(vbs_templ, , , True)
             newdoc.SaveAs(vbs_doc)
         Else
-            ' Without a template, the document path itself is used as the template. The result
-            ' is a new document based on it, not that file opened for editing.
-            newdoc = WordGlobal_definst.Documents.Add(vbs_doc, , , True)
+            ' Without a template, the document at the resolved path is opened for editing.
+            newdoc = WordGlobal_definst.Documents.Open(vbs_doc)
         End If
         newdoc.Activate()
 
@@ -231,6 +230,7 @@ Public Class ODocument
     End Function
     Public Function Close(Optional ByVal save As Boolean = True, Optional ByVal compatibility As Boolean = True) As Boolean
         If save Then
+            newdoc.Close(Word.WdSaveOptions.wdSaveChanges)
         Else
             newdoc.Close(Word.WdSaveOptions.wdDoNotSaveChanges)
         End If

@@ -48,6 +48,11 @@ Public Class ODABAHlpFunctTests
         hlp.WriteText(Nothing, " more")
         hlp.CloseDoc(False)
         Assert.Equal("Header" & Environment.NewLine & "typed", File.ReadAllText(setup.FilePath("doc.txt")))
+
+        hlp.OpenDoc(setup.Ini, "DOC")
+        hlp.WriteText(Nothing, " more")
+        hlp.CloseDoc()
+        Assert.Equal("Header" & Environment.NewLine & "typed more", File.ReadAllText(setup.FilePath("doc.txt")))
     End Sub
 
     <Fact>
@@ -110,10 +115,12 @@ Public Class ODABAHlpFunctTests
     Public Sub ImportStoresEditedValuesAndNestedOnes()
         Assert.Empty(Import("Header" & vbLf & "<O_Position><O_Path>Person</O_Path><O_Key>Miller</O_Key><O_Text><O_Name>name</O_Name>Anne Miller</O_Text>" &
                             "<O_Position><O_Path>.children</O_Path><O_Key>Tom</O_Key><O_Text><O_Name>name</O_Name>Thomas</O_Text></O_Position>" &
+                            "<O_Position><O_Path>Person</O_Path><O_Key>Smith</O_Key><O_Text><O_Name>age</O_Name>38</O_Text></O_Position>" &
                             "<O_Key>Jones</O_Key><O_Text><O_Name>age</O_Name>5</O_Text></O_Position>"))
         Dim persons = setup.Data.Element("Person").Elements("instance").ToList()
         Assert.Equal("Anne Miller", persons(0).Element("name").Value)
         Assert.Equal("Thomas", persons(0).Element("children").Element("instance").Element("name").Value)
+        Assert.Equal("38", persons(1).Element("age").Value)
         Assert.Equal("Jones", persons(2).Attribute("key").Value)
         Assert.Equal("5", persons(2).Element("age").Value)
     End Sub

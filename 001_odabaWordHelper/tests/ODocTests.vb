@@ -42,7 +42,9 @@ Public Class ODocTests
         doc.WordGlobal_definst.Selection.SetRange(0, 0)
         Assert.True(doc.Find("Ann"))
         Assert.False(doc.Find("Ann"))
-        doc.Close(False)
+        doc.ReplaceText("Ann", "Bob")
+        doc.Close()
+        Assert.Equal("Dear Bob" & Environment.NewLine, File.ReadAllText(setup.FilePath("doc.txt")))
     End Sub
 
     <Fact>

@@ -661,12 +661,12 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// A Dictionary proxy is set up as an ObjectSpace wrapper rather than a proxy. Only the pointer
-    /// type changes in the cast.
+    /// A Dictionary proxy is set up as an ObjectSpace proxy. Only the pointer type changes in the
+    /// cast.
     /// </summary>
     internal static unsafe dotnet_connector.jd* InitDictionaryProxy(dotnet_connector.jd* native, odaba.Dictionary value)
     {
-        InitObjectSpaceWrapper((dotnet_connector.gw*)native, value);
+        InitObjectSpaceProxy((dotnet_connector.d*)native, value);
         return native;
     }
 
