@@ -25,7 +25,7 @@ Public Class ODABAHlpFunct
     Public pos_begin As Short
 
     Public Function OpenDS(ByRef inifile As String, ByRef section As String) As Boolean
-        Dim dash As [Option]
+        Dim opt As [Option]
         Dim arg As String = " (inifile='" + inifile + "', section='" + section + "') "
         OpenDS = True
         odaba.Application.initialize(inifile, section) 'nothing would work without these lines
@@ -42,9 +42,9 @@ Public Class ODABAHlpFunct
         End If
 
         ' Sets the DSC_Language option to English.
-        dash = New [Option]("DSC_Language")
+        opt = New [Option]("DSC_Language")
 
-        dash.assign("English")
+        opt.assign("English")
 
     End Function
 
@@ -59,24 +59,24 @@ Public Class ODABAHlpFunct
     End Function
 
     Public Function OpenDoc(ByRef inifile As String, ByRef docname As String, Optional ByRef templatename As String = "") As Boolean
-        Dim dash As [Option]
+        Dim opt As [Option]
         Dim dname As String
         WordGlobal_definst = New Word.Global
 
         ' docname and templatename are option names, and Option.toString resolves them to file
         ' names.
-        dash = New [Option](docname)
-        dname = dash.toString()
+        opt = New [Option](docname)
+        dname = opt.toString()
 
         If templatename <> "" Then
-            dash = New [Option](templatename)
+            opt = New [Option](templatename)
 
-            Dim uname As String = dash.toString()
+            Dim tname As String = opt.toString()
 
-            newdoc = Me.WordGlobal_definst.documents.Add(uname, , , True)
+            newdoc = Me.WordGlobal_definst.Documents.Add(tname, , , True)
             newdoc.SaveAs(dname)
         Else
-            newdoc = Me.WordGlobal_definst.documents.Open(dname)
+            newdoc = Me.WordGlobal_definst.Documents.Open(dname)
         End If
 
         Call newdoc.Activate()
@@ -234,34 +234,34 @@ Public Class ODABAHlpFunct
     End Function
 
     Public Function ProcessPosition(ByVal ph As [Property]) As Boolean
-        Dim striw As String
+        Dim prop_path As String
         Dim lph As [Property]
-        Dim pbegin As OSIString
+        Dim pname As OSIString
 
         ' pos_begin counts open positions, and Key and Text tags are accepted only while it is
         ' above zero.
         pos_begin += 1
 
-        striw = GetTaggedString(PATH_BEG, PATH_END)
-        If striw <> "" Then
+        prop_path = GetTaggedString(PATH_BEG, PATH_END)
+        If prop_path <> "" Then
 
             ' A leading "." marks a path relative to ph. Without it the path is opened from the
             ' object space for writing.
-            If Mid(striw, 1, 1) = "." Then
-                striw = Mid(striw, 2)
+            If Mid(prop_path, 1, 1) = "." Then
+                prop_path = Mid(prop_path, 2)
             Else
                 ph = Nothing
             End If
 
             If ph Is Nothing Then
-                pbegin = CType(striw, String) 'convert to OSIString
-                lph = New [Property](Me.dbo_handle, pbegin, AccessModes.om_write)
+                pname = CType(prop_path, String) 'convert to OSIString
+                lph = New [Property](Me.dbo_handle, pname, AccessModes.om_write)
             Else
-                lph = ph.property(striw)
+                lph = ph.property(prop_path)
             End If
 
             If lph Is Nothing Then
-                MsgBox("Failed to open database property'" & striw & "'")
+                MsgBox("Failed to open database property'" & prop_path & "'")
             Else
                 ProcessText(lph)
             End If
