@@ -129,8 +129,6 @@ Public Class ODABAHlpFunct
     End Function
 
     Public Function Find(ByRef string1 As String) As Boolean
-        Dim res As Boolean
-
         ' Collapsing the selection to its end makes each search continue after the previous match.
         ' Tags are matched case-sensitively.
         Me.WordGlobal_definst.Selection.SetRange(Me.WordGlobal_definst.Selection.Range.End, Me.WordGlobal_definst.Selection.Range.End)
@@ -148,9 +146,7 @@ Public Class ODABAHlpFunct
             .MatchAllWordForms = False
         End With
 
-        res = Me.WordGlobal_definst.Selection.Find.Execute()
-
-        Find = res
+        Find = Me.WordGlobal_definst.Selection.Find.Execute()
 
     End Function
 
@@ -254,7 +250,7 @@ Public Class ODABAHlpFunct
             End If
 
             If ph Is Nothing Then
-                pname = CType(prop_path, String) 'convert to OSIString
+                pname = prop_path 'convert to OSIString
                 lph = New [Property](Me.dbo_handle, pname, AccessModes.om_write)
             Else
                 lph = ph.property(prop_path)
@@ -300,7 +296,7 @@ Public Class ODABAHlpFunct
 
                         str_name = GetTaggedString(KEY_BEG, KEY_END)
 
-                        key = CType(str_name, String)  'convert to odaba key
+                        key = str_name  'convert to odaba key
 
                         ph.provide(key)
                     Else
@@ -332,9 +328,9 @@ Public Class ODABAHlpFunct
                         ' The name tag sits inside the text tags, so the value is taken from the
                         ' end of </O_Name> to the start of </O_Text>. Word marks paragraphs with
                         ' CR alone, and this turns each one into CR LF.
-                        sValue = Replace(Me.WordGlobal_definst.Selection.Range.Text, Chr(13), Chr(13) + Chr(10))
+                        sValue = Replace(Me.WordGlobal_definst.Selection.Range.Text, vbCr, vbCrLf)
 
-                        ph.value(CType(lpName, String)).assign(CType(sValue, String))
+                        ph.value(lpName).assign(sValue)
                     Else
                         MsgBox("Sequence error: Text found before position")
                     End If
@@ -437,7 +433,7 @@ Public Class ODABAHlpFunct
             Dim pname As OSIString
 
             If ph Is Nothing Then
-                pname = CType(prop_path, String)
+                pname = prop_path
                 GetProperty = New [Property](Me.dbo_handle, pname, AccessModes.om_read)
             Else
                 GetProperty = ph.property(prop_path)

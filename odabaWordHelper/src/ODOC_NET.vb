@@ -90,15 +90,10 @@ Public Class OProperty
     ''' reads by position.
     ''' </summary>
     Public Function Read(ByRef key As String) As Boolean
-        Dim ret_key As New odaba.Key(key)
-        Dim retval As Boolean = False
-        If prop.tryGet(ret_key) Then retval = True
-        Return retval
+        Return prop.tryGet(New odaba.Key(key))
     End Function
     Public Function Read(ByVal num As Integer) As Boolean
-        Dim retval As Boolean = False
-        If prop.tryGet(num) Then retval = True
-        Return retval
+        Return prop.tryGet(num)
     End Function
     ''' <summary>
     ''' read_opt is passed through to the ODABA cursor call unchanged. The result is False when
