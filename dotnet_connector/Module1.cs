@@ -8,8 +8,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.il* CreateTimeProxy(dotnet_connector.il* native, odaba.Time value)
     {
         InitTimeProxy(native, value);
-        dotnet_connector.il* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.ij* CreateDateTimeWrapper(dotnet_connector.ij* native, odaba.DateTime value)
@@ -26,16 +25,14 @@ internal partial class Module1
     /// </summary>
     internal static unsafe dotnet_connector.io* GetDateTimeHandle(odaba.DateTime that)
     {
-        dotnet_connector.io* result = (dotnet_connector.io*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.io*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.DateTime GetDateTime(dotnet_connector.io* native)
     {
         // A direct cast: if the object registered at this handle is of another type, this throws
         // InvalidCastException instead of returning null.
-        odaba.DateTime result = (odaba.DateTime)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.DateTime)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.ik* InitDateTimeProxy(dotnet_connector.ik* native, odaba.DateTime value)
@@ -632,15 +629,13 @@ internal partial class Module1
     internal static unsafe dotnet_connector.d* CreateObjectSpaceProxy(dotnet_connector.d* native, odaba.ObjectSpace value)
     {
         InitObjectSpaceProxy(native, value);
-        dotnet_connector.d* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.jd* CreateDictionaryProxy(dotnet_connector.jd* native, odaba.Dictionary value)
     {
         InitDictionaryProxy(native, value);
-        dotnet_connector.jd* result = native;
-        return result;
+        return native;
     }
 
     /// <summary>
@@ -649,15 +644,13 @@ internal partial class Module1
     /// </summary>
     internal static unsafe dotnet_connector.eb* GetDictionaryHandle(odaba.Dictionary that)
     {
-        dotnet_connector.eb* result = (dotnet_connector.eb*)GetObjectSpaceHandle(that);
-        return result;
+        return (dotnet_connector.eb*)GetObjectSpaceHandle(that);
     }
 
     internal static unsafe odaba.Dictionary GetDictionary(dotnet_connector.eb* native)
     {
         // This throws InvalidCastException if the ObjectSpace at this handle is not a Dictionary.
-        odaba.Dictionary result = (odaba.Dictionary)GetObjectSpace((dotnet_connector.ea*)native);
-        return result;
+        return (odaba.Dictionary)GetObjectSpace((dotnet_connector.ea*)native);
     }
 
     /// <summary>
@@ -681,8 +674,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.jl* CreateEnumeratorDefinitionProxy(dotnet_connector.jl* native, odaba.EnumeratorDefinition value)
     {
         InitEnumeratorDefinitionProxy(native, value);
-        dotnet_connector.jl* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.jk* CreateEnumeratorDefinitionWrapper(dotnet_connector.jk* native, odaba.EnumeratorDefinition value)
@@ -693,14 +685,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.jn* GetEnumeratorDefinitionHandle(odaba.EnumeratorDefinition that)
     {
-        dotnet_connector.jn* result = (dotnet_connector.jn*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.jn*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.EnumeratorDefinition GetEnumeratorDefinition(dotnet_connector.jn* native)
     {
-        odaba.EnumeratorDefinition result = (odaba.EnumeratorDefinition)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.EnumeratorDefinition)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.jl* InitEnumeratorDefinitionProxy(dotnet_connector.jl* native, odaba.EnumeratorDefinition value)
@@ -731,15 +721,13 @@ internal partial class Module1
     internal static unsafe dotnet_connector.jt* CreatePropertyProxy(dotnet_connector.jt* native, odaba.Property value)
     {
         InitPropertyProxy(native, value);
-        dotnet_connector.jt* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.js* CreateValueWrapper(dotnet_connector.js* native, odaba.Value value)
     {
         InitValueWrapper(native, value);
-        dotnet_connector.js* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.jr* CreateGlobalVariableWrapper(dotnet_connector.jr* native, odaba.GlobalVariable value)
@@ -753,14 +741,12 @@ internal partial class Module1
     {
         // A GlobalVariable is resolved through the Property handle, which in turn is the generic
         // object handle.
-        dotnet_connector.jw* result = (dotnet_connector.jw*)GetPropertyHandle(that);
-        return result;
+        return (dotnet_connector.jw*)GetPropertyHandle(that);
     }
 
     internal static unsafe odaba.GlobalVariable GetGlobalVariable(dotnet_connector.jw* native)
     {
-        odaba.GlobalVariable result = (odaba.GlobalVariable)GetProperty((dotnet_connector.gl*)native);
-        return result;
+        return (odaba.GlobalVariable)GetProperty((dotnet_connector.gl*)native);
     }
 
     /// <summary>
@@ -774,14 +760,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.gl* GetPropertyHandle(odaba.Property that)
     {
-        dotnet_connector.gl* result = (dotnet_connector.gl*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.gl*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.Property GetProperty(dotnet_connector.gl* native)
     {
-        odaba.Property result = (odaba.Property)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.Property)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.js* InitValueWrapper(dotnet_connector.js* native, odaba.Value value)
@@ -807,8 +791,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.kb* CreateIndexDefinitionProxy(dotnet_connector.kb* native, odaba.IndexDefinition value)
     {
         InitIndexDefinitionProxy(native, value);
-        dotnet_connector.kb* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.ka* CreateIndexDefinitionWrapper(dotnet_connector.ka* native, odaba.IndexDefinition value)
@@ -819,14 +802,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.ke* GetIndexDefinitionHandle(odaba.IndexDefinition that)
     {
-        dotnet_connector.ke* result = (dotnet_connector.ke*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.ke*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.IndexDefinition GetIndexDefinition(dotnet_connector.ke* native)
     {
-        odaba.IndexDefinition result = (odaba.IndexDefinition)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.IndexDefinition)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.kb* InitIndexDefinitionProxy(dotnet_connector.kb* native, odaba.IndexDefinition value)
@@ -846,15 +827,13 @@ internal partial class Module1
     internal static unsafe dotnet_connector.kc* CreateTypeDefinitionProxy(dotnet_connector.kc* native, odaba.TypeDefinition value)
     {
         InitTypeDefinitionProxy(native, value);
-        dotnet_connector.kc* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.kj* CreateInstanceProxy(dotnet_connector.kj* native, odaba.Instance value)
     {
         InitInstanceProxy(native, value);
-        dotnet_connector.kj* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.kh* InitInstanceWrapper(dotnet_connector.kh* native, odaba.Instance value)
@@ -870,8 +849,7 @@ internal partial class Module1
         // An Instance handle is obtained through the TypedString handle. A TypedString is found
         // through the String handle, and a String through the generic object handle. The pointer
         // casts along this chain assume each handle type begins with its base handle.
-        dotnet_connector.kl* result = (dotnet_connector.kl*)GetTypedStringHandle(that);
-        return result;
+        return (dotnet_connector.kl*)GetTypedStringHandle(that);
     }
 
     /// <summary>
@@ -881,20 +859,17 @@ internal partial class Module1
     /// </summary>
     internal static unsafe odaba.Instance GetInstance(dotnet_connector.kl* native)
     {
-        odaba.Instance result = (odaba.Instance)GetTypedString((dotnet_connector.kp*)native);
-        return result;
+        return (odaba.Instance)GetTypedString((dotnet_connector.kp*)native);
     }
 
     internal static unsafe dotnet_connector.kp* GetTypedStringHandle(odaba.TypedString that)
     {
-        dotnet_connector.kp* result = (dotnet_connector.kp*)GetStringHandle(that);
-        return result;
+        return (dotnet_connector.kp*)GetStringHandle(that);
     }
 
     internal static unsafe odaba.TypedString GetTypedString(dotnet_connector.kp* native)
     {
-        odaba.TypedString result = (odaba.TypedString)GetString((dotnet_connector.kq*)native);
-        return result;
+        return (odaba.TypedString)GetString((dotnet_connector.kq*)native);
     }
 
     internal static unsafe dotnet_connector.kj* InitInstanceProxy(dotnet_connector.kj* native, odaba.Instance value)
@@ -913,14 +888,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.kq* GetStringHandle(odaba.String that)
     {
-        dotnet_connector.kq* result = (dotnet_connector.kq*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.kq*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.String GetString(dotnet_connector.kq* native)
     {
-        odaba.String result = (odaba.String)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.String)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.ki* InitTypedStringProxy(dotnet_connector.ki* native, odaba.TypedString value)
@@ -940,8 +913,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.kr* CreateKeyProxy(dotnet_connector.kr* native, odaba.Key value)
     {
         InitKeyProxy(native, value);
-        dotnet_connector.kr* result = native;
-        return result;
+        return native;
     }
 
     /// <summary>
@@ -950,14 +922,12 @@ internal partial class Module1
     /// </summary>
     internal static unsafe dotnet_connector.kt* GetKeyHandle(odaba.Key that)
     {
-        dotnet_connector.kt* result = (dotnet_connector.kt*)GetTypedStringHandle(that);
-        return result;
+        return (dotnet_connector.kt*)GetTypedStringHandle(that);
     }
 
     internal static unsafe odaba.Key GetKey(dotnet_connector.kt* native)
     {
-        odaba.Key result = (odaba.Key)GetTypedString((dotnet_connector.kp*)native);
-        return result;
+        return (odaba.Key)GetTypedString((dotnet_connector.kp*)native);
     }
 
     internal static unsafe dotnet_connector.kr* InitKeyProxy(dotnet_connector.kr* native, odaba.Key value)
@@ -984,8 +954,7 @@ internal partial class Module1
     /// </summary>
     internal static uint CopyTypesToUInt(odaba.CopyTypes value)
     {
-        uint result = (uint)value;
-        return result;
+        return (uint)value;
     }
 
     internal static unsafe void DisconnectObjectSpaceContext(dotnet_connector.lb* native, dotnet_connector.ja* managed_handle)
@@ -1008,16 +977,14 @@ internal partial class Module1
     /// </summary>
     internal static unsafe dotnet_connector.ja* GetObjectSpaceContextHandle(odaba.ObjectSpaceContext that)
     {
-        dotnet_connector.ja* result = (dotnet_connector.ja*)GetContextHandle(that);
-        return result;
+        return (dotnet_connector.ja*)GetContextHandle(that);
     }
 
     internal static unsafe odaba.ObjectSpaceContext GetObjectSpaceContext(dotnet_connector.ja* native)
     {
         // This throws InvalidCastException if the context at this handle is not an
         // ObjectSpaceContext.
-        odaba.ObjectSpaceContext result = (odaba.ObjectSpaceContext)GetContext((dotnet_connector.hm*)native);
-        return result;
+        return (odaba.ObjectSpaceContext)GetContext((dotnet_connector.hm*)native);
     }
 
     internal static unsafe dotnet_connector.la* CreateObjectSpaceContextProxy(dotnet_connector.la* native, odaba.ObjectSpaceContext value)
@@ -1042,14 +1009,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.lf* GetOptionHandle(odaba.Option that)
     {
-        dotnet_connector.lf* result = (dotnet_connector.lf*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.lf*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.Option GetOption(dotnet_connector.lf* native)
     {
-        odaba.Option result = (odaba.Option)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.Option)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.ld* InitOptionProxy(dotnet_connector.ld* native, odaba.Option value)
@@ -1069,8 +1034,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.li* CreateOSIStringProxy(dotnet_connector.li* native, odaba.OSIString value)
     {
         InitOSIStringProxy(native, value);
-        dotnet_connector.li* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.lh* CreateOSIStringValue(dotnet_connector.lh* native, odaba.OSIString value)
@@ -1085,14 +1049,12 @@ internal partial class Module1
     {
         // OSIString and StringList are both reached through the String handle, then the object
         // handle.
-        dotnet_connector.lk* result = (dotnet_connector.lk*)GetStringHandle(that);
-        return result;
+        return (dotnet_connector.lk*)GetStringHandle(that);
     }
 
     internal static unsafe odaba.OSIString GetOSIString(dotnet_connector.lk* native)
     {
-        odaba.OSIString result = (odaba.OSIString)GetString((dotnet_connector.kq*)native);
-        return result;
+        return (odaba.OSIString)GetString((dotnet_connector.kq*)native);
     }
 
     internal static unsafe dotnet_connector.li* InitOSIStringProxy(dotnet_connector.li* native, odaba.OSIString value)
@@ -1112,8 +1074,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.kh* CreateInstanceWrapper(dotnet_connector.kh* native, odaba.Instance value)
     {
         InitInstanceWrapper(native, value);
-        dotnet_connector.kh* result = native;
-        return result;
+        return native;
     }
 
     /// <summary>
@@ -1121,8 +1082,7 @@ internal partial class Module1
     /// </summary>
     internal static uint ReplaceOptionsToUInt(odaba.ReplaceOptions value)
     {
-        uint result = (uint)value;
-        return result;
+        return (uint)value;
     }
 
     internal static unsafe void DisconnectPropertyContext(dotnet_connector.lt* native, dotnet_connector.jb* managed_handle)
@@ -1136,8 +1096,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.ls* CreatePropertyContextProxy(dotnet_connector.ls* native, odaba.PropertyContext value)
     {
         InitPropertyContextProxy(native, value);
-        dotnet_connector.ls* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.iu* CreatePropertyContextWrapper(dotnet_connector.iu* native, odaba.PropertyContext value)
@@ -1148,15 +1107,13 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.jb* GetPropertyContextHandle(odaba.PropertyContext that)
     {
-        dotnet_connector.jb* result = (dotnet_connector.jb*)GetContextHandle(that);
-        return result;
+        return (dotnet_connector.jb*)GetContextHandle(that);
     }
 
     internal static unsafe odaba.PropertyContext GetPropertyContext(dotnet_connector.jb* native)
     {
         // This throws InvalidCastException if the context at this handle is not a PropertyContext.
-        odaba.PropertyContext result = (odaba.PropertyContext)GetContext((dotnet_connector.hm*)native);
-        return result;
+        return (odaba.PropertyContext)GetContext((dotnet_connector.hm*)native);
     }
 
     internal static unsafe dotnet_connector.ls* InitPropertyContextProxy(dotnet_connector.ls* native, odaba.PropertyContext value)
@@ -1176,8 +1133,7 @@ internal partial class Module1
     internal static unsafe dotnet_connector.gz* CreatePropertyDefinitionProxy(dotnet_connector.gz* native, odaba.PropertyDefinition value)
     {
         InitPropertyDefinitionProxy(native, value);
-        dotnet_connector.gz* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.je* CreatePropertyDefinitionWrapper(dotnet_connector.je* native, odaba.PropertyDefinition value)
@@ -1188,14 +1144,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.lw* GetPropertyDefinitionHandle(odaba.PropertyDefinition that)
     {
-        dotnet_connector.lw* result = (dotnet_connector.lw*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.lw*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.PropertyDefinition GetPropertyDefinition(dotnet_connector.lw* native)
     {
-        odaba.PropertyDefinition result = (odaba.PropertyDefinition)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.PropertyDefinition)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.gz* InitPropertyDefinitionProxy(dotnet_connector.gz* native, odaba.PropertyDefinition value)
@@ -1220,14 +1174,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.mc* GetServerHandle(odaba.Server that)
     {
-        dotnet_connector.mc* result = (dotnet_connector.mc*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.mc*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.Server GetServer(dotnet_connector.mc* native)
     {
-        odaba.Server result = (odaba.Server)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.Server)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe dotnet_connector.ma* InitServerProxy(dotnet_connector.ma* native, odaba.Server value)
@@ -1250,20 +1202,17 @@ internal partial class Module1
     /// </summary>
     internal static double ToNativeDouble(double value)
     {
-        double result = value;
-        return result;
+        return value;
     }
 
     internal static double ToManagedDouble(double value)
     {
-        double result = value;
-        return result;
+        return value;
     }
 
     internal static sbyte ToNativeSByte(sbyte value)
     {
-        sbyte result = value;
-        return result;
+        return value;
     }
 
     /// <summary>
@@ -1272,14 +1221,12 @@ internal partial class Module1
     /// </summary>
     internal static odaba.StringCodingTypes ToStringCodingTypes(uint value)
     {
-        odaba.StringCodingTypes result = (odaba.StringCodingTypes)value;
-        return result;
+        return (odaba.StringCodingTypes)value;
     }
 
     internal static uint StringCodingTypesToUInt(odaba.StringCodingTypes value)
     {
-        uint result = (uint)value;
-        return result;
+        return (uint)value;
     }
 
     /// <summary>
@@ -1288,8 +1235,7 @@ internal partial class Module1
     /// </summary>
     internal static unsafe ushort* PassCharPointer(ushort* value)
     {
-        ushort* result = value;
-        return result;
+        return value;
     }
 
     /// <summary>
@@ -1297,15 +1243,13 @@ internal partial class Module1
     /// </summary>
     internal static unsafe void* PassPointer(void* value)
     {
-        void* result = value;
-        return result;
+        return value;
     }
 
     internal static unsafe dotnet_connector.ia* CreateStringProxy(dotnet_connector.ia* native, odaba.String value)
     {
         InitStringProxy(native, value);
-        dotnet_connector.ia* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe void DisconnectStringList(dotnet_connector.mm* native, dotnet_connector.mn* managed_handle)
@@ -1319,20 +1263,17 @@ internal partial class Module1
     internal static unsafe dotnet_connector.ml* CreateStringListProxy(dotnet_connector.ml* native, odaba.StringList value)
     {
         InitStringListProxy(native, value);
-        dotnet_connector.ml* result = native;
-        return result;
+        return native;
     }
 
     internal static unsafe dotnet_connector.mn* GetStringListHandle(odaba.StringList that)
     {
-        dotnet_connector.mn* result = (dotnet_connector.mn*)GetStringHandle(that);
-        return result;
+        return (dotnet_connector.mn*)GetStringHandle(that);
     }
 
     internal static unsafe odaba.StringList GetStringList(dotnet_connector.mn* native)
     {
-        odaba.StringList result = (odaba.StringList)GetString((dotnet_connector.kq*)native);
-        return result;
+        return (odaba.StringList)GetString((dotnet_connector.kq*)native);
     }
 
     internal static unsafe dotnet_connector.ml* InitStringListProxy(dotnet_connector.ml* native, odaba.StringList value)
@@ -1351,14 +1292,12 @@ internal partial class Module1
 
     internal static unsafe dotnet_connector.gm* GetTimeHandle(odaba.Time that)
     {
-        dotnet_connector.gm* result = (dotnet_connector.gm*)GetObjectHandle(that);
-        return result;
+        return (dotnet_connector.gm*)GetObjectHandle(that);
     }
 
     internal static unsafe odaba.Time GetTime(dotnet_connector.gm* native)
     {
-        odaba.Time result = (odaba.Time)GetObject((dotnet_connector.bx*)native);
-        return result;
+        return (odaba.Time)GetObject((dotnet_connector.bx*)native);
     }
 
     internal static unsafe void DisconnectTypeContext(dotnet_connector.mr* native, dotnet_connector.jc* managed_handle)
@@ -1415,7 +1354,6 @@ internal partial class Module1
     {
         // The TypeContext proxy is initialised in place, and the caller's pointer is returned.
         InitTypeContextProxy(native, value);
-        dotnet_connector.iv* result = native;
-        return result;
+        return native;
     }
 }
